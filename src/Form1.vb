@@ -220,6 +220,7 @@ Public Class Form1
         Next uu
         pandt.DrawLine(System.Drawing.Pens.Black, 0, 100, 300, 100)  '横
         pandt.DrawLine(System.Drawing.Pens.Black, 0, 0, 0, 200)  '縦
+        pandt.Dispose()
 
     End Sub
 
