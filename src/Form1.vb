@@ -10,7 +10,7 @@ Public Class Form1
         ' Single counters index these arrays; without Option Strict they convert to integer
         ' indexes.
         Dim gc(100), g(11, 101), helly(11, 101), prp(11) As Single
-        Dim Prob, alfa As Single
+        Dim beta, alfa As Single
         Dim capin1, highcap, capdelta As Single
         Dim cap1, cap2, rn, rn1, cp, c1, distance, kfk, sai As Single
         Dim y1, y2, y3, y4 As Single
@@ -27,11 +27,11 @@ Public Class Form1
         '-------------系数と刻み幅-------------------------
         'capmax=((1/beta-1)/alfa)^(1/(alfa-1))
         'delta=2*capmax/100
-        Prob = 0.95
+        beta = 0.95
         alfa = 0.33
-        ' highcap is the capital where alfa*k^(alfa-1) equals 1/Prob-1, about 15.5 here. That
+        ' highcap is the capital where alfa*k^(alfa-1) equals 1/beta-1, about 15.5 here. That
         ' makes capdelta about 0.31, and the grid ends at twice highcap.
-        highcap = (Math.Pow(((1 / Prob - 1) / alfa), (1 / (alfa - 1))))
+        highcap = (Math.Pow(((1 / beta - 1) / alfa), (1 / (alfa - 1))))
         capdelta = 2 * highcap / 100
 
         '-----資本ストックのグリッド-----
@@ -110,11 +110,11 @@ Public Class Form1
                         '　　　 (2)器数が10期、100通りあるので
                         '　　　 (3)10通り分を(delta分)で推計。
                         '-------------
-                        kfk = kfk + Prob * (1 + capin1) / c1    'オイラー方程式の右辺の合計  s'の次
+                        kfk = kfk + beta * (1 + capin1) / c1    'オイラー方程式の右辺の合計  s'の次
                     Next prun2
                     ' Each of the 10 shocks gets the same weight 1/10.
                     kfk = kfk / 10   'オイラー方程式の右辺の平均　s'の次は ○について10通りな
-                    ' With u'(c)=1/c, the Euler equation 1/c = E[Prob*(1+f')/c'] gives c as the
+                    ' With u'(c)=1/c, the Euler equation 1/c = E[beta*(1+f')/c'] gives c as the
                     ' reciprocal of the averaged right side.
                     helly(prun1, cpc) = 1 / kfk 'オイラー方程式の平均　総資本数×生産物の確率　の逆数
                 Next prun1
