@@ -9,10 +9,10 @@ Public Class Form1
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' Single counters index these arrays; without Option Strict they convert to integer
         ' indexes.
-        Dim gc(100), g(11, 101), helly(11, 101), prp(11) As Single
+        Dim gc(100), g(11, 101), gnew(11, 101), prp(11) As Single
         Dim beta, alfa As Single
-        Dim capin1, highcap, capdelta As Single
-        Dim cap1, cap2, rn, rn1, cp, c1, distance, kfk, sai As Single
+        Dim mpk, highcap, capdelta As Single
+        Dim cap1, cap2, rn, rn1, cp, c1, distance, rhs, sai As Single
         Dim y1, y2, y3, y4 As Single
         Dim pandt As Graphics
         Dim pa, ca, pq, count, cpc, prun1, prun2, uu, j As Single
@@ -94,11 +94,11 @@ Public Class Form1
             ' starting guess c = output, and the interpolation still reads them.
             For cpc = 10 To 90                '　資本数10から90
                 For prun1 = 1 To 10         '　資本数／生産量
-                    kfk = 0             'オイラー方程式の右辺の計算
+                    rhs = 0             'オイラー方程式の右辺の計算
                     For prun2 = 1 To 10     ' s' 次を0 10
                         cap1 = gc(cpc) + prp(prun1) * (gc(cpc) ^ alfa) - g(prun1, cpc)  'k(t+1)=k(t)+g(s,k)-c
                         ' cap1 must be positive, or the negative power gives infinity or NaN.
-                        capin1 = prp(prun2) * alfa * (cap1 ^ (alfa - 1))     'k(t+1)=capstock s=capstockdark k=capshare and depreciate
+                        mpk = prp(prun2) * alfa * (cap1 ^ (alfa - 1))     'f'(k(t+1)) under the next shock
                         rn = cap1 / capdelta                                'k(t+1)^_
                         '-----線形補間-----
                         rn1 = Int(rn)       'k(t+1)^- kaifu
@@ -110,13 +110,13 @@ Public Class Form1
                         '　　　 (2)器数が10期、100通りあるので
                         '　　　 (3)10通り分を(delta分)で推計。
                         '-------------
-                        kfk = kfk + beta * (1 + capin1) / c1    'オイラー方程式の右辺の合計  s'の次
+                        rhs = rhs + beta * (1 + mpk) / c1    'オイラー方程式の右辺の合計  s'の次
                     Next prun2
                     ' Each of the 10 shocks gets the same weight 1/10.
-                    kfk = kfk / 10   'オイラー方程式の右辺の平均　s'の次は ○について10通りな
+                    rhs = rhs / 10   'オイラー方程式の右辺の平均　s'の次は ○について10通りな
                     ' With u'(c)=1/c, the Euler equation 1/c = E[beta*(1+f')/c'] gives c as the
                     ' reciprocal of the averaged right side.
-                    helly(prun1, cpc) = 1 / kfk 'オイラー方程式の平均　総資本数×生産物の確率　の逆数
+                    gnew(prun1, cpc) = 1 / rhs 'オイラー方程式の平均　総資本数×生産物の確率　の逆数
                 Next prun1
             Next cpc
 
@@ -131,15 +131,15 @@ Public Class Form1
             sai = 0
             For cpc = 10 To 90
                 For prun1 = 1 To 10
-                    sai = sai + (g(prun1, cpc) - helly(prun1, cpc)) ^ 2
+                    sai = sai + (g(prun1, cpc) - gnew(prun1, cpc)) ^ 2
                 Next prun1
             Next cpc
 
             ' The copy comes after sai, so the change is measured against the old policy. It also
-            ' comes after all of helly is built, so every point in a pass reads the same old g.
+            ' comes after all of gnew is built, so every point in a pass reads the same old g.
             For cpc = 10 To 90
                 For prun1 = 1 To 10
-                    g(prun1, cpc) = helly(prun1, cpc)
+                    g(prun1, cpc) = gnew(prun1, cpc)
                 Next prun1
             Next cpc
 
