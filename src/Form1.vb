@@ -12,9 +12,9 @@ Public Class Form1
         Dim gc(100), g(11, 101), gnew(11, 101), prp(11) As Single
         Dim beta, alfa As Single
         Dim mpk, highcap, capdelta As Single
-        Dim cap1, cap2, rn, rn1, cp, c1, distance, rhs, sai As Single
-        Dim y1, y2, y3, y4 As Single
-        Dim pandt As Graphics
+        Dim cap1, cap2, rn, rn1, cp, c1, cmin, rhs, sai As Single
+        Dim x1, x2, y1, y2 As Single
+        Dim canvas As Graphics
         Dim pa, ca, pq, count, cpc, prun1, prun2, uu, j As Single
 
 
@@ -194,12 +194,12 @@ Public Class Form1
             ki(uu + 1) = ki(uu) + prp(j) * (ki(uu) ^ alfa) - c(uu)
         Next uu
 
-        ' distance holds the smallest consumption and cx the largest; both are used for scaling.
-        distance = c(0)    '----------最大距離----最小距離----------
+        ' cmin holds the smallest consumption and cx the largest; both are used for scaling.
+        cmin = c(0)    '----------最大距離----最小距離----------
         cx = c(0)
         For uu = 1 To 99
-            If c(uu) < distance Then
-                distance = c(uu)
+            If c(uu) < cmin Then
+                cmin = c(uu)
             End If
             If c(uu) > cx Then
                 cx = c(uu)
@@ -208,19 +208,19 @@ Public Class Form1
         Next uu
 
         '-----作図----
-        pandt = PictureBox1.CreateGraphics()
+        canvas = PictureBox1.CreateGraphics()
         For uu = 0 To 98
-            y1 = 3 * uu
-            y2 = 3 * (uu + 1)
+            x1 = 3 * uu
+            x2 = 3 * (uu + 1)
             ' Maps the smallest c to y=100 and the largest to y=0. This needs cx greater than
-            ' distance.
-            y3 = 100 - 100 * (c(uu) - distance) / (cx - distance)   '3行目 傾き 位置
-            y4 = 100 - 100 * (c(uu + 1) - distance) / (cx - distance)
-            pandt.DrawLine(System.Drawing.Pens.Red, y1, y3, y2, y4)
+            ' cmin.
+            y1 = 100 - 100 * (c(uu) - cmin) / (cx - cmin)   '3行目 傾き 位置
+            y2 = 100 - 100 * (c(uu + 1) - cmin) / (cx - cmin)
+            canvas.DrawLine(System.Drawing.Pens.Red, x1, y1, x2, y2)
         Next uu
-        pandt.DrawLine(System.Drawing.Pens.Black, 0, 100, 300, 100)  '横
-        pandt.DrawLine(System.Drawing.Pens.Black, 0, 0, 0, 200)  '縦
-        pandt.Dispose()
+        canvas.DrawLine(System.Drawing.Pens.Black, 0, 100, 300, 100)  '横
+        canvas.DrawLine(System.Drawing.Pens.Black, 0, 0, 0, 200)  '縦
+        canvas.Dispose()
 
     End Sub
 
