@@ -31,7 +31,7 @@ Public Class Form1
         alfa = 0.33
         ' highcap is the capital where alfa*k^(alfa-1) equals 1/beta-1, about 15.5 here. That
         ' makes capdelta about 0.31, and the grid ends at twice highcap.
-        highcap = (Math.Pow(((1 / beta - 1) / alfa), (1 / (alfa - 1))))
+        highcap = Math.Pow((1 / beta - 1) / alfa, 1 / (alfa - 1))
         capdelta = 2 * highcap / 100
 
         '-----資本ストックのグリッド-----
